@@ -35,6 +35,7 @@ namespace SimplestWseServiceVB
             base.Dispose(disposing);
         }
 
+        [WebMethod]
         public string GetTime(bool ShowSeconds)
         {
             // Both branches read DateTime.Now, the server's local time zone rather than UTC.

@@ -1,0 +1,1 @@
+<%@ Application Inherits="SimplestWseServiceVB.Global" Language="C#" %>

@@ -1,0 +1,1 @@
+<%@ WebService Class="SimplestWseServiceVB.Service1" Language="C#" %>
