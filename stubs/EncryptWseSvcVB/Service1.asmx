@@ -1,0 +1,1 @@
+<%@ WebService Class="EncryptWseSvcVB.Service1" Language="VB" %>
