@@ -1,0 +1,1 @@
+<%@ WebService Class="GeoPhone.GeoPhone" Language="C#" %>
