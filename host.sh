@@ -4,7 +4,7 @@
 # Usage: bash host.sh start | stop
 root=$(cd "$(dirname "$0")" && pwd)
 run=/tmp/webhost
-apps=/SimplestWseServiceVB:$root/002_SimplestWseServiceVB/src,/EncryptWseSvcVB:$root/stubs/EncryptWseSvcVB,/gp:$root/stubs/GeoPhone
+apps=/SimplestWseServiceVB:$root/002_SimplestWseServiceVB/src,/EncryptWseSvcVB:$root/stubs/EncryptWseSvcVB,/gp:$root/stubs/GeoPhone,/MapPoint:$root/stubs/MapPoint
 case "$1" in
 start)
   mkdir -p $run; nginx -s quit 2>/dev/null || true

@@ -57,6 +57,14 @@ namespace SmartDeviceApplication1
 		}
 
 		/// <summary>
+		/// The main entry point for the application.
+		/// </summary>
+		static void Main()
+		{
+			Application.Run(new ShowCurrentLocationMap());
+		}
+
+		/// <summary>
 		/// Clean up any resources being used.
 		/// </summary>
 		protected override void Dispose( bool disposing )
@@ -222,6 +230,7 @@ namespace SmartDeviceApplication1
 			pushPins[0].IconDataSource = "MapPoint.Icons";
 			pushPins[0].LatLong = viewsByScale[0].CenterPoint; 
 			pushPins[0].LabelNearbyRoads = true;
+			mapSpec.Pushpins = pushPins;
 
 			//render this map
 			System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor;
@@ -235,6 +244,13 @@ namespace SmartDeviceApplication1
 		/// </summary>
 		private void MyOwnFinishCoughUpMap(IAsyncResult ar)
 		{
+			// The render completes on a worker thread; the controls are changed on the form's own.
+			if (this.InvokeRequired)
+			{
+				this.BeginInvoke(new AsyncCallback(MyOwnFinishCoughUpMap), new object[] { ar });
+				return;
+			}
+
 			// Reset the cursor back to its default
 			System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default;
 
@@ -327,6 +343,20 @@ namespace SmartDeviceApplication1
 		private void menuItem5_Click(object sender, System.EventArgs e)
 		{
 		
+		}
+
+		/// <summary>
+		/// Hands the arrow keys to KeyDown, as the phone does, instead of letting them move the
+		/// focus between the scroll bars.
+		/// </summary>
+		protected override bool ProcessDialogKey(Keys keyData)
+		{
+			if (keyData == Keys.Left || keyData == Keys.Right || keyData == Keys.Up || keyData == Keys.Down)
+			{
+				OnKeyDown(new KeyEventArgs(keyData));
+				return true;
+			}
+			return base.ProcessDialogKey(keyData);
 		}
 
 		/// <summary>
