@@ -52,6 +52,8 @@ namespace SmartDeviceApplication1
 		{
 			// Required for Windows Form Designer support
 			InitializeComponent();
+			// The render's callback is handed to the form's thread through its handle, so that exists first.
+			CreateHandle();
 			MyOwnStartCoughUpMap();
 			
 		}
