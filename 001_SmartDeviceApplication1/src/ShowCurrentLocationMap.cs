@@ -332,7 +332,7 @@ namespace SmartDeviceApplication1
 
 		/// <summary>
 		/// Calculates the shortest route from the phone to home with a blocking call on the UI
-		/// thread.
+		/// thread and lists its directions, as SelectAddress does for an address.
 		/// </summary>
 		private void menuItem11_Click(object sender, System.EventArgs e)
 		{
@@ -340,6 +340,9 @@ namespace SmartDeviceApplication1
 			waypoints[0] = Globals.PhoneLatLong;
 			waypoints[1] = Globals.HomeLatLong;
 			net.mappoint.staging.Route myroute = Globals.RouteService.CalculateSimpleRoute(waypoints, "MapPoint.NA", net.mappoint.staging.SegmentPreference.Shortest);
+
+			RouteDirectionsDisplay dlg = new RouteDirectionsDisplay(myroute);
+			dlg.ShowDialog();
 		}
 
 		private void menuItem5_Click(object sender, System.EventArgs e)

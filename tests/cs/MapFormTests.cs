@@ -39,7 +39,7 @@ namespace Tests
         }
 
         // Opens the start form and waits until its first map is in place.
-        static ShowCurrentLocationMap OpenMap()
+        internal static ShowCurrentLocationMap OpenMap()
         {
             ShowCurrentLocationMap form = new ShowCurrentLocationMap();
             form.Show();

@@ -1,0 +1,1 @@
+<%@ WebService Class="MapPoint.FindService" Language="C#" %>

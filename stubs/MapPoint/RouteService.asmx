@@ -1,0 +1,1 @@
+<%@ WebService Class="MapPoint.RouteService" Language="C#" %>
