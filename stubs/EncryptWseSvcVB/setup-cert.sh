@@ -5,10 +5,12 @@
 set -e
 cd "$(dirname "$0")"
 mkdir -p App_Data
+# Whatever WSE2QuickStartServer certificate the store holds (another checkout's, say) goes first,
+# so that part 005 finds the one this stand-in holds the key of.
+for hash in $(certmgr -list -c -m My | grep -A3 "Subject Name: *CN=WSE2QuickStartServer" | sed -n 's/.*Unique Hash: *//p'); do
+  certmgr -del -c -m My $hash > /dev/null
+done
 if [ ! -f App_Data/server.pfx ]; then
-  for hash in $(certmgr -list -c -m My | grep -A3 "Subject Name: *CN=WSE2QuickStartServer" | sed -n 's/.*Unique Hash: *//p'); do
-    certmgr -del -c -m My $hash > /dev/null
-  done
   openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj /CN=WSE2QuickStartServer -keyout App_Data/key.pem -out App_Data/cert.pem 2> /dev/null
   openssl pkcs12 -export -in App_Data/cert.pem -inkey App_Data/key.pem -out App_Data/server.pfx -passout pass: \
     -keypbe PBE-SHA1-3DES -certpbe PBE-SHA1-3DES -macalg sha1
