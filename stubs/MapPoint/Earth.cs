@@ -12,12 +12,14 @@ namespace MapPoint
 {
 	internal static class Earth
 	{
+		private const double Radius = 6371000;
+
 		/// <summary>
 		/// Metres along a great circle for an angle in degrees.
 		/// </summary>
 		internal static double Metres(double degrees)
 		{
-			return degrees * Math.PI / 180 * 6371000;
+			return Radians(degrees) * Radius;
 		}
 
 		/// <summary>
@@ -27,7 +29,7 @@ namespace MapPoint
 		{
 			double north = Radians(to.Latitude - from.Latitude), east = Radians(to.Longitude - from.Longitude);
 			double a = Math.Pow(Math.Sin(north / 2), 2) + Math.Cos(Radians(from.Latitude)) * Math.Cos(Radians(to.Latitude)) * Math.Pow(Math.Sin(east / 2), 2);
-			return Metres(2 * Math.Atan2(Math.Sqrt(a), Math.Sqrt(1 - a)) * 180 / Math.PI);
+			return 2 * Math.Atan2(Math.Sqrt(a), Math.Sqrt(1 - a)) * Radius;
 		}
 
 		/// <summary>
@@ -43,7 +45,7 @@ namespace MapPoint
 			return points[(int)Math.Round(degrees / 45) % 8];
 		}
 
-		private static double Radians(double degrees)
+		internal static double Radians(double degrees)
 		{
 			return degrees * Math.PI / 180;
 		}

@@ -48,7 +48,7 @@ namespace MapPoint
 					double metresPerPixel = view.MapScale * options.Zoom * 0.00028;
 					foreach (Pushpin pin in specification.Pushpins ?? new Pushpin[0])
 					{
-						float x = (float)(width / 2 + Earth.Metres(pin.LatLong.Longitude - view.CenterPoint.Longitude) * Math.Cos(view.CenterPoint.Latitude * Math.PI / 180) / metresPerPixel - options.PanHorizontal * width);
+						float x = (float)(width / 2 + Earth.Metres(pin.LatLong.Longitude - view.CenterPoint.Longitude) * Math.Cos(Earth.Radians(view.CenterPoint.Latitude)) / metresPerPixel - options.PanHorizontal * width);
 						float y = (float)(height / 2 - Earth.Metres(pin.LatLong.Latitude - view.CenterPoint.Latitude) / metresPerPixel - options.PanVertical * height);
 						graphics.FillEllipse(Brushes.Red, x - 4, y - 4, 8, 8);
 						graphics.DrawString(pin.Label, font, Brushes.DarkRed, x + 6, y - 6);

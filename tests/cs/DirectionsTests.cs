@@ -54,11 +54,6 @@ namespace Tests
             return directions;
         }
 
-        static void Click(object form, string menuItem)
-        {
-            Field<MenuItem>(form, menuItem).PerformClick();
-        }
-
         [Fact]
         public void KnownAddressListsDirectionsAndAnUnknownOneIsNotFound()
         {

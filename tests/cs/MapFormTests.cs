@@ -31,6 +31,11 @@ namespace Tests
             }
         }
 
+        internal static void Click(object form, string menuItem)
+        {
+            Field<MenuItem>(form, menuItem).PerformClick();
+        }
+
         static byte[] Png(Image image)
         {
             MemoryStream png = new MemoryStream();
@@ -71,13 +76,13 @@ namespace Tests
             {
                 PictureBox picture = Field<PictureBox>(form, "pictureBox1");
                 Image first = picture.Image;
-                Field<MenuItem>(form, "menuItem7").PerformClick();
+                Click(form, "menuItem7");
                 WaitFor(() => picture.Image != first);
                 Image zoomedIn = picture.Image;
                 Assert.Equal(0.5, Field<double>(form, "ZoomFactor"));
                 Assert.NotEqual(Png(first), Png(zoomedIn));
 
-                Field<MenuItem>(form, "menuItem8").PerformClick();
+                Click(form, "menuItem8");
                 WaitFor(() => picture.Image != zoomedIn);
                 Assert.Equal(1.0, Field<double>(form, "ZoomFactor"));
                 Assert.Equal(Png(first), Png(picture.Image));
