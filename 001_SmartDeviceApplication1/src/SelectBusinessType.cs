@@ -103,11 +103,11 @@ namespace SmartDeviceApplication1
 				net.mappoint.staging.FindNearbySpecification findspecification = new net.mappoint.staging.FindNearbySpecification();
 				findspecification.DataSourceName = "NavTech.NA";
 				// Searches within a distance of 10 around the phone's position, filtered by the
-				// entity type name set below.
+				// entity type of the business type chosen in the combo box.
 				findspecification.Distance = 10;
 				findspecification.LatLong = Globals.PhoneLatLong;
 				findspecification.Filter = new net.mappoint.staging.FindFilter();
-				findspecification.Filter.EntityTypeName = "SIC3578";
+				findspecification.Filter.EntityTypeName = new string[] {"SIC5541", "SIC3578", "SIC5813"}[comboBox1.SelectedIndex];
 
 				net.mappoint.staging.FindResults results = Globals.FindService.FindNearby(findspecification);
 

@@ -84,10 +84,13 @@ namespace Tests
         }
 
         [Fact]
-        public void BusinessesNearThePhoneAreReportedAndNoneWhenNoneIsInRange()
+        public void BusinessesOfTheChosenTypeNearThePhoneAreReportedAndNoneWhenNoneIsInRange()
         {
             using (SelectBusinessType form = new SelectBusinessType())
             {
+                Assert.Equal(new[] { "Dock Street Gas: 617-555-0104" },
+                    WhileModal(() => Click(form, "menuItem1"), shown => Assert.Fail("no form")));
+                Field<ComboBox>(form, "comboBox1").SelectedIndex = 1;
                 Assert.Equal(new[] { "Harbor Bank ATM: 617-555-0101", "Pier Credit Union ATM: 617-555-0102" },
                     WhileModal(() => Click(form, "menuItem1"), shown => Assert.Fail("no form")));
 
