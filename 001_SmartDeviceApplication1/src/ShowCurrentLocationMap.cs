@@ -261,8 +261,11 @@ namespace SmartDeviceApplication1
 			try  
 			{
 				mapImages = Globals.RenderService.EndGetMap(ar);
+				System.Drawing.Image previous = pictureBox1.Image;
 				pictureBox1.Image = 
 					new System.Drawing.Bitmap(new System.IO.MemoryStream(mapImages[0].MimeData.Bits));
+				if (previous != null)
+					previous.Dispose();
 
 				collected = false;
 			}

@@ -76,16 +76,17 @@ namespace Tests
             {
                 PictureBox picture = Field<PictureBox>(form, "pictureBox1");
                 Image first = picture.Image;
+                byte[] firstPng = Png(first);
                 Click(form, "menuItem7");
                 WaitFor(() => picture.Image != first);
                 Image zoomedIn = picture.Image;
                 Assert.Equal(0.5, Field<double>(form, "ZoomFactor"));
-                Assert.NotEqual(Png(first), Png(zoomedIn));
+                Assert.NotEqual(firstPng, Png(zoomedIn));
 
                 Click(form, "menuItem8");
                 WaitFor(() => picture.Image != zoomedIn);
                 Assert.Equal(1.0, Field<double>(form, "ZoomFactor"));
-                Assert.Equal(Png(first), Png(picture.Image));
+                Assert.Equal(firstPng, Png(picture.Image));
             }
         }
 
@@ -103,8 +104,11 @@ namespace Tests
                 Assert.Equal(0, picture.Left);
                 Assert.Same(first, picture.Image);
 
+                int moved = -1;
+                picture.LocationChanged += delegate { moved = Thread.CurrentThread.ManagedThreadId; };
                 PressKey(form, Keys.Left);
                 WaitFor(() => picture.Image != first && scrollBar.Value == 3);
+                Assert.Equal(Thread.CurrentThread.ManagedThreadId, moved);
                 Assert.Equal(-0.5, Field<double>(form, "PanHorizontal"));
                 Assert.Equal(-60, picture.Left);
                 Assert.NotEqual(Color.Red.ToArgb(), ((Bitmap)picture.Image).GetPixel(146, 148).ToArgb());
