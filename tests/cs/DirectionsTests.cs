@@ -88,17 +88,16 @@ namespace Tests
         {
             using (SelectBusinessType form = new SelectBusinessType())
             {
-                Assert.Equal(new[] { "Dock Street Gas: 617-555-0104" },
-                    WhileModal(() => Click(form, "menuItem1"), shown => Assert.Fail("no form")));
+                List<string> Fetch() => WhileModal(() => Click(form, "menuItem1"), shown => Assert.Fail("no form"));
+                Assert.Equal(new[] { "Dock Street Gas: 617-555-0104" }, Fetch());
                 Field<ComboBox>(form, "comboBox1").SelectedIndex = 1;
-                Assert.Equal(new[] { "Harbor Bank ATM: 617-555-0101", "Pier Credit Union ATM: 617-555-0102" },
-                    WhileModal(() => Click(form, "menuItem1"), shown => Assert.Fail("no form")));
+                Assert.Equal(new[] { "Harbor Bank ATM: 617-555-0101", "Pier Credit Union ATM: 617-555-0102" }, Fetch());
 
                 LatLong phone = Globals.PhoneLatLong;
                 Globals.PhoneLatLong = new LatLong();
                 try
                 {
-                    Assert.Empty(WhileModal(() => Click(form, "menuItem1"), shown => Assert.Fail("no form")));
+                    Assert.Empty(Fetch());
                 }
                 finally
                 {
