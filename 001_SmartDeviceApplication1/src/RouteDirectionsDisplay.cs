@@ -97,7 +97,7 @@ namespace SmartDeviceApplication1
 				mapSpec.Options = mapOptions;
 				mapSpec.DataSourceName = "MapPoint.NA";
 				mapSpec.Route = myRoute;
-				net.mappoint.staging.MapImage[] mapImages = new net.mappoint.staging.MapImage[1];
+				net.mappoint.staging.MapImage[] mapImages;
 
 				try
 				{ 

@@ -256,7 +256,7 @@ namespace SmartDeviceApplication1
 			// Reset the cursor back to its default
 			System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default;
 
-			net.mappoint.staging.MapImage[] mapImages = new net.mappoint.staging.MapImage[1];
+			net.mappoint.staging.MapImage[] mapImages;
 
 			try  
 			{
