@@ -187,7 +187,7 @@ namespace SmartDeviceApplication1
 			this.Controls.Add(this.pictureBox1);
 			this.Menu = this.mainMenu1;
 			this.Text = "Your Current Location";
-			this.KeyDown += new System.Windows.Forms.KeyEventHandler(this.Form2_KeyDown);
+			this.KeyDown += new System.Windows.Forms.KeyEventHandler(this.ShowCurrentLocationMap_KeyDown);
 			
 		}
 
@@ -372,7 +372,7 @@ namespace SmartDeviceApplication1
 		/// an end, the arrow pans the server map by 0.5 and fetches again, and the refetch resets
 		/// both bars to 3.
 		/// </summary>
-		private void Form2_KeyDown(object sender, System.Windows.Forms.KeyEventArgs e)
+		private void ShowCurrentLocationMap_KeyDown(object sender, System.Windows.Forms.KeyEventArgs e)
 		{
 			switch(e.KeyCode)
 			{
