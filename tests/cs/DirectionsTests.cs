@@ -10,7 +10,7 @@ using static Tests.MapFormTests;
 
 namespace Tests
 {
-    // Jobs 4 to 7: part 001's directions and nearby search against the mapping service's stand-in.
+    // Part 001's directions and nearby search against the mapping service's stand-in.
     [Collection("part 001's forms")]
     public class DirectionsTests
     {

@@ -3,7 +3,7 @@ using Xunit;
 
 namespace Tests
 {
-    // Job 9: part 003's DOTSGeoPhone against the phone-data service's stand-in, which refuses every licence key.
+    // Part 003's DOTSGeoPhone against the phone-data service's stand-in, which refuses every licence key.
     public class GeoPhoneTests
     {
         static DOTSGeoPhone GeoPhone()

@@ -5,7 +5,7 @@ using Xunit;
 
 namespace Tests
 {
-    // Job 8: GetTime of part 002, asked through the running web host.
+    // GetTime of part 002, asked through the running web host.
     public class GetTimeTests
     {
         static string GetTime(bool showSeconds)

@@ -11,7 +11,7 @@ using Xunit;
 
 namespace Tests
 {
-    // Jobs 1 to 3: part 001's start form against the mapping service's stand-in in the web host.
+    // Part 001's start form against the mapping service's stand-in in the web host.
     [Collection("part 001's forms")]
     public class MapFormTests
     {

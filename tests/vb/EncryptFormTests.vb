@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports EncryptWseClientVB
 Imports Xunit
 
-' Job 11: Do It on part 005's Form1, against the encrypting time service's stand-in in the web host.
+' Do It on part 005's Form1, against the encrypting time service's stand-in in the web host.
 Public Class EncryptFormTests
 
     ' Ticks the two boxes as asked, clicks Do It and returns what label1 then shows.

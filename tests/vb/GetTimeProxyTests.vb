@@ -3,7 +3,7 @@ Imports System.Net
 Imports SimplestWseClientVB.localhost
 Imports Xunit
 
-' Job 10: GetTime of part 002 through part 004's proxies, against the running web host.
+' GetTime of part 002 through part 004's proxies, against the running web host.
 Public Class GetTimeProxyTests
 
     ' Fails unless the answer is the local time now, in the long form with seconds or the short one.
